@@ -105,6 +105,7 @@ Partial Public Class frmComprobacionesCaja
         conBDInforme = disco + procesador
         AbroConexionInformes()
         nombreBase = obtenerNombreBD()
+        lista = New List(Of String)
         ' "%E_N" is the default language value; it is replaced only when IDIOMAS has a row
         ' whose NOMBRE is not null, and only the first row is read.
         idiomaTraduccion = "%E_N"
@@ -130,12 +131,13 @@ Partial Public Class frmComprobacionesCaja
     End Sub
 
     ''' <summary>
-    ''' Only turns pairs visible and never hides any. The keys "cmdEmpresa", "cmdProveedores",
-    ''' "Secciones_", "cmdProductos" and "Servicios_Generales" map to the employee, supplier,
-    ''' section, product and service pairs.
+    ''' Only turns pairs visible and never hides any. The keys "cmdEmpresa" or DEPENDIENTES,
+    ''' "cmdProveedores", "Secciones_" or SECCIONES, "cmdProductos" or PRODUCTOS and
+    ''' "Servicios_Generales" or SERVICIOS map to the employee, supplier, section, product and
+    ''' service pairs.
     ''' </summary>
     Sub PantallaInicial()
-        If lista.Contains("cmdEmpresa") Then
+        If lista.Contains("cmdEmpresa") Or lista.Contains("DEPENDIENTES") Then
             Me.lblEmpleado.Visible = True
             Me.cmdEmpleado.Visible = True
         End If
@@ -143,21 +145,21 @@ Partial Public Class frmComprobacionesCaja
             Me.lblProveedor.Visible = True
             Me.cmdProveedor.Visible = True
         End If
-        If Me.lista.Contains("Secciones_") Then
+        If Me.lista.Contains("Secciones_") Or lista.Contains("SECCIONES") Then
             Me.lblSeccion.Visible = True
             Me.cmdSeccion.Visible = True
         End If
-        If lista.Contains("cmdProductos") Then
+        If lista.Contains("cmdProductos") Or lista.Contains("PRODUCTOS") Then
             Me.lblProducto.Visible = True
             Me.cmdProducto.Visible = True
         End If
-        If lista.Contains("Servicios_Generales") Then
+        If lista.Contains("Servicios_Generales") Or lista.Contains("SERVICIOS") Then
             Me.lblServicio.Visible = True
             Me.cmdServicio.Visible = True
         End If
     End Sub
 
-    Private Sub ImagenTitulo_Click(sender As Object, e As EventArgs)
+    Private Sub ImagenTitulo_Click(sender As Object, e As EventArgs) Handles ImagenTitulo.Click
         ' The help file is looked up by the lower-cased title text, so a title of "Caja" opens
         ' ayuda\caja.chm under the startup folder, and only if that file exists.
         If File.Exists(Application.StartupPath & "\ayuda\" & LCase(Replace(Me.lblTitulo.Text, "", "")) & ".chm") Then
