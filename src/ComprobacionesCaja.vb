@@ -39,8 +39,9 @@ Public Class ComprobacionesCaja
     End Sub
 
     Public Function Comprobar() As Boolean
-        ' Builds defined with CAJA_BAZAR skip both the table check and the window.
-        Dim err_ejecuta As Boolean = 1
+        ' Builds defined with CAJA_BAZAR skip both the table check and the window. True only
+        ' when the window is shown.
+        Dim err_ejecuta As Boolean = 0
 #If Not CAJA_BAZAR Then
 
 
@@ -162,9 +163,8 @@ Public Class ComprobacionesCaja
 
         End Select
 
-        ' Checked for every line after the Select, so on the service lines above, a matching
-        ' SERVICIOS is added a second time.
-        If (TableExists(bd, "SERVICIOS") = True) Then
+        ' Checked for every line after the Select; the service lines above have already added it.
+        If Not listaTablas.Contains("SERVICIOS") AndAlso (TableExists(bd, "SERVICIOS") = True) Then
             hayQueComprobar = 1
             listaTablas.Add("SERVICIOS")
         End If

@@ -246,9 +246,12 @@ Partial Public Class frmComprobacionesCaja
 
     Private Sub frmComprobacionesCaja_Resize(sender As Object, e As EventArgs) Handles Me.Resize
 
-        ' Maximizing does not raise ResizeBegin or ResizeEnd, so only the maximized state is
-        ' rescaled here, from the last baseline.
-        If Me.WindowState = FormWindowState.Maximized Then
+        ' Maximizing and restoring do not raise ResizeBegin or ResizeEnd, so the maximized state,
+        ' and the normal state right after it, are rescaled here, from the last baseline.
+        Static estadoAnterior As FormWindowState
+        Dim restaurado As Boolean = estadoAnterior = FormWindowState.Maximized And Me.WindowState = FormWindowState.Normal
+        estadoAnterior = Me.WindowState
+        If Me.WindowState = FormWindowState.Maximized Or restaurado Then
             'guardo ancho y largo actual
             Dim tamaño_ActualAncho As Double = Me.Width
             Dim tamaño_ActualAlto As Double = Me.Height
@@ -317,7 +320,8 @@ Partial Public Class frmComprobacionesCaja
     End Sub
 
     ''' <summary>
-    ''' If the dialog is cancelled, conn is never assigned.
+    ''' If the dialog is cancelled, or the chosen file can't be opened, conn is set to the
+    ''' configured database (con).
     ''' </summary>
     Private Sub ConexionAbierta()
         'declaro los componentes para abrir la base y el nombre de la base que quiero abrir
@@ -347,6 +351,9 @@ Partial Public Class frmComprobacionesCaja
                     Try
                         conn.Open()
                     Catch ex As Exception
+                        MessageBox.Show("Error al abrir la base de datos " & ex.Message)
+                        conn = New OleDbConnection(con)
+                        conn.Open()
                     End Try
                 End If
             Catch Ex As Exception
@@ -354,6 +361,8 @@ Partial Public Class frmComprobacionesCaja
             End Try
             'si no has seleccionado archivo
         Else
+            conn = New OleDbConnection(con)
+            conn.Open()
         End If
     End Sub
 
@@ -364,9 +373,9 @@ Partial Public Class frmComprobacionesCaja
     Function obtenerNombreBD() As String
         Dim nombre As String = ""
         nombre = Split(Path.GetFileName(conn.DataSource), ".mdb")(0)
-        ' The test is a plain substring search over the whole lower-cased connection string;
-        ' when it matches, conn.Database is used in place of the file name.
-        If LCase(conexion._conexion.ConnectionString).Contains("be") Or LCase(conexion._conexion.ConnectionString).Contains("ri") Then
+        ' When the connection string names a catalog or database, conn.Database is used in place
+        ' of the file name.
+        If LCase(conexion._conexion.ConnectionString).Contains("initial catalog") Or LCase(conexion._conexion.ConnectionString).Contains("database") Then
             nombre = conn.Database
         End If
         Return UCase(nombre)
@@ -385,13 +394,16 @@ Partial Public Class frmComprobacionesCaja
         Dim cadConexionPro As String = con
         Dim oConexionPro As New OleDbConnection(cadConexionPro)
         oConexionPro.Open()
-        Dim cBD As New ConexionBD(oConexionPro)
-        Dim reg As DataTableReader = cBD.ConsultaBD_DataTableReader("SELECT NOMBRE,PROCESADOR FROM EMPRESAS WHERE CODEMPRESA = 1")
-        If reg.Read Then
-            disco = reg("NOMBRE")
-            procesador = reg("PROCESADOR")
-        End If
-        oConexionPro.Close()
+        Try
+            Dim cBD As New ConexionBD(oConexionPro)
+            Dim reg As DataTableReader = cBD.ConsultaBD_DataTableReader("SELECT NOMBRE,PROCESADOR FROM EMPRESAS WHERE CODEMPRESA = 1")
+            If reg.Read Then
+                disco = reg("NOMBRE")
+                procesador = reg("PROCESADOR")
+            End If
+        Finally
+            oConexionPro.Close()
+        End Try
     End Sub
 
 End Class

@@ -99,7 +99,7 @@ Module Pruebas
     End Sub
 
     Sub BotonDeProductoAbreSuModulo()
-        For Each caso() As String In {New String() {"BARRA.mdb", "", "Productos.frm_PrincipalTextil"},
+        For Each caso() As String In {New String() {"BARRIO.mdb", "", "Productos.frm_PrincipalTextil"},
                                       New String() {"pan.mdb", ";Database=TPVPANADERIA", "Productos.frm_PrincipalPanaderia"},
                                       New String() {"caja.mdb", "", "Productos.frm_Principal"}}
             Dim f As Form = Ventana(Base(caso(0), "PRODUCTOS+", caso(1)), "PRODUCTOS")
@@ -149,11 +149,29 @@ Module Pruebas
         Comprueba("DEPENDIENTES FORMAS_DE_PAGO SECCIONES PRODUCTOS SERVICIOS", Comprobar(Base("l_TPVHOSTELERIA_1.mdb", todas), Nothing))
         Comprueba("DEPENDIENTES FORMAS_DE_PAGO SECCIONES PRODUCTOS SERVICIOS", Comprobar(Base("l_TPVOTRA_1.mdb", todas), Nothing))
         Comprueba("DEPENDIENTES FORMAS_DE_PAGO PRODUCTOS SECCIONES SERVICIOS", Comprobar(Base("l_TPVESTANDAR_1.mdb", todas), Nothing))
-        Comprueba("DEPENDIENTES FORMAS_DE_PAGO FAMILIAS SERVICIOS SERVICIOS", Comprobar(Base("l_TPVCLINICA_1.mdb", todas), Nothing))
+        Comprueba("DEPENDIENTES FORMAS_DE_PAGO FAMILIAS SERVICIOS", Comprobar(Base("l_TPVCLINICA_1.mdb", todas), Nothing))
     End Sub
 
     Sub TablaAusenteNoCuenta()
         Comprueba("DEPENDIENTES", Comprobar(Base("t_TPVHOSTELERIA_1.mdb", "DEPENDIENTES+"), Nothing))
+    End Sub
+
+    Sub InicioSinElegirBase()
+        ' The standalone start with its file dialog cancelled opens on the configured database.
+        Directory.CreateDirectory(Carpeta)
+        Directory.SetCurrentDirectory(Carpeta)
+        Dim cancelar As New Timer With {.Interval = 100}
+        AddHandler cancelar.Tick, Sub()
+                                      For i As Integer = Application.OpenForms.Count - 1 To 0 Step -1
+                                          If Application.OpenForms(i).Modal Then Application.OpenForms(i).DialogResult = DialogResult.Cancel
+                                      Next
+                                  End Sub
+        cancelar.Start()
+        Dim inicio As New ComprobacionesCaja.frmComprobacionesCaja()
+        cancelar.Stop()
+        inicio.Show()
+        Application.DoEvents()
+        Salir(inicio)
     End Sub
 
     <STAThread>
@@ -166,7 +184,8 @@ Module Pruebas
             {"RedimensionarEscala", AddressOf RedimensionarEscala},
             {"TraduceSalvoEspañol", AddressOf TraduceSalvoEspañol},
             {"TablasSegunLineaDeProducto", AddressOf TablasSegunLineaDeProducto},
-            {"TablaAusenteNoCuenta", AddressOf TablaAusenteNoCuenta}}
+            {"TablaAusenteNoCuenta", AddressOf TablaAusenteNoCuenta},
+            {"InicioSinElegirBase", AddressOf InicioSinElegirBase}}
         Dim fallos As Integer = 0
         For Each prueba As KeyValuePair(Of String, Action) In pruebas
             Try
