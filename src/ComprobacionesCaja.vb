@@ -41,7 +41,7 @@ Public Class ComprobacionesCaja
     Public Function Comprobar() As Boolean
         ' Builds defined with CAJA_BAZAR skip both the table check and the window. True only
         ' when the window is shown.
-        Dim err_ejecuta As Boolean = 0
+        Dim err_ejecuta As Boolean = False
 #If Not CAJA_BAZAR Then
 
 
@@ -50,7 +50,7 @@ Public Class ComprobacionesCaja
             Dim form As frmComprobacionesCaja = frmComprobacionesCaja.Instance(_conexion, _disco, _proc, _tamaño, _idiomaTrad, listaTablas)
 
             form.Show()
-            err_ejecuta = 1
+            err_ejecuta = True
         End If
 #End If
         Return err_ejecuta
@@ -58,7 +58,7 @@ Public Class ComprobacionesCaja
     End Function
 
     Friend Function TableExists(ByVal bd As ConexionBD, ByVal nombreTabla As String) As Boolean
-        Dim existeTabla As Boolean = 0
+        Dim existeTabla As Boolean = False
 
 
         ' Counts rows whose CODIGO is 0 and NOMBRE is 'NO EXISTE'. The table name is joined into
@@ -72,7 +72,7 @@ Public Class ComprobacionesCaja
             ' A table is reported only when at least one such row exists; an empty reader leaves
             ' the result False.
             If exixsteNumero > 0 Then
-                existeTabla = 1
+                existeTabla = True
             End If
 
         End If
@@ -95,18 +95,18 @@ Public Class ComprobacionesCaja
     End Function
 
     Private Function comprobacionTablasBDTPV() As Boolean
-        Dim hayQueComprobar As Boolean = 0
+        Dim hayQueComprobar As Boolean = False
 
         Dim bd As New ConexionBD(_conexion)
         ' Recreated on each call, so the list holds only this run's matches, in the order checked.
         listaTablas = New List(Of String)
         If TableExists(bd, "DEPENDIENTES") = True Then
-            hayQueComprobar = 1
+            hayQueComprobar = True
             listaTablas.Add("DEPENDIENTES")
         End If
 
         If TableExists(bd, "FORMAS_DE_PAGO") = True Then
-            hayQueComprobar = 1
+            hayQueComprobar = True
             listaTablas.Add("FORMAS_DE_PAGO")
         End If
 
@@ -116,48 +116,48 @@ Public Class ComprobacionesCaja
             Case "TPVHOSTELERIA"
 
                 If (TableExists(bd, "SECCIONES")) = True Then
-                    hayQueComprobar = 1
+                    hayQueComprobar = True
                     listaTablas.Add("SECCIONES")
                 End If
 
                 If (TableExists(bd, "PRODUCTOS")) = True Then
-                    hayQueComprobar = 1
+                    hayQueComprobar = True
                     listaTablas.Add("PRODUCTOS")
                 End If
             Case "TPVAVANZADO", "TPVESTANDAR"
                 'tablas TPVAVANZADO
 
                 If (TableExists(bd, "PRODUCTOS")) = True Then
-                    hayQueComprobar = 1
+                    hayQueComprobar = True
                     listaTablas.Add("PRODUCTOS")
                 End If
 
                 If (TableExists(bd, "SECCIONES")) = True Then
-                    hayQueComprobar = 1
+                    hayQueComprobar = True
                     listaTablas.Add("SECCIONES")
                 End If
 
             Case "TPVPELUQUERIA", "TPVALQUILER", "TPVESTETICA", "TPVVETERINARIO", "TPVCLINICA", "TPVACADEMIA", "TPVPARKING", "TPVSPORTCLUB", "TPVPSICOLOGIA", "TPVAGENCIA"
                 'TABLAS DE SERVICIOS
                 If (TableExists(bd, "FAMILIAS")) = True Then
-                    hayQueComprobar = 1
+                    hayQueComprobar = True
                     listaTablas.Add("FAMILIAS")
                 End If
 
                 If (TableExists(bd, "SERVICIOS")) = True Then
-                    hayQueComprobar = 1
+                    hayQueComprobar = True
                     listaTablas.Add("SERVICIOS")
                 End If
 
             Case Else
 
                 If (TableExists(bd, "SECCIONES")) = True Then
-                    hayQueComprobar = 1
+                    hayQueComprobar = True
                     listaTablas.Add("SECCIONES")
                 End If
 
                 If (TableExists(bd, "PRODUCTOS")) = True Then
-                    hayQueComprobar = 1
+                    hayQueComprobar = True
                     listaTablas.Add("PRODUCTOS")
                 End If
 
@@ -165,7 +165,7 @@ Public Class ComprobacionesCaja
 
         ' Checked for every line after the Select; the service lines above have already added it.
         If Not listaTablas.Contains("SERVICIOS") AndAlso (TableExists(bd, "SERVICIOS") = True) Then
-            hayQueComprobar = 1
+            hayQueComprobar = True
             listaTablas.Add("SERVICIOS")
         End If
 
