@@ -68,10 +68,10 @@ Public Class ComprobacionesCaja
 
         If dt.Read Then
 
-            Dim exixsteNumero As String = dt.Item(0)
+            Dim existeNumero As String = dt.Item(0)
             ' A table is reported only when at least one such row exists; an empty reader leaves
             ' the result False.
-            If exixsteNumero > 0 Then
+            If existeNumero > 0 Then
                 existeTabla = True
             End If
 
