@@ -162,8 +162,8 @@ Partial Public Class frmComprobacionesCaja
     Private Sub ImagenTitulo_Click(sender As Object, e As EventArgs) Handles ImagenTitulo.Click
         ' The help file is looked up by the lower-cased title text, so a title of "Caja" opens
         ' ayuda\caja.chm under the startup folder, and only if that file exists.
-        If File.Exists(Application.StartupPath & "\ayuda\" & LCase(Replace(Me.lblTitulo.Text, "", "")) & ".chm") Then
-            Process.Start(Application.StartupPath & "\ayuda\" & LCase(Replace(Me.lblTitulo.Text, "", "")) & ".chm")
+        If File.Exists(Application.StartupPath & "\ayuda\" & LCase(Me.lblTitulo.Text) & ".chm") Then
+            Process.Start(Application.StartupPath & "\ayuda\" & LCase(Me.lblTitulo.Text) & ".chm")
         End If
     End Sub
 
