@@ -5,7 +5,6 @@
 ' construction.
 Imports System.IO
 Imports System.Data.OleDb
-Imports System.Collections.Generic
 Imports Utilidades
 
 Public Class ComprobacionesCaja
